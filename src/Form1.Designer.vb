@@ -225,7 +225,7 @@ Partial Class Form1
         Me.Controls.Add(Me.Run_NTAG)
         Me.Controls.Add(Me.Action_Recording)
         Me.Name = "Form1"
-        Me.Text = "BT NFC Writer"
+        Me.Text = "BT NFC Writer - Readers and Tags"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

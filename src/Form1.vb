@@ -183,7 +183,7 @@ Public Class Form1
             Action_Recording_Temp += Text_MsgBox_Info(12) & vbCrLf
             Return 6
         End If
-        Action_Recording_Temp += Text_MsgBox_Info(18) & NTAG_Product_Name & vbCrLf
+        Action_Recording_Temp += "   - " & Text_MsgBox_Info(18) & NTAG_Product_Name & vbCrLf
         CardActiveFlag = True
         Return 0
     End Function

@@ -88,6 +88,29 @@ Module Program
         End While
     End Sub
 
+    Declare Function dup Lib "libc" (ByVal Fd As Integer) As Integer
+    Declare Function dup2 Lib "libc" (ByVal Fd As Integer, ByVal Fd2 As Integer) As Integer
+    Declare Function creat Lib "libc" (ByVal Name As String, ByVal Mode As Integer) As Integer
+    Declare Function close Lib "libc" (ByVal Fd As Integer) As Integer
+
+    ''' <summary>
+    ''' Runs Action and returns what the stand-in reader printed meanwhile.
+    ''' </summary>
+    Function Signals(ByVal Action As Action) As String
+        Dim Log = Path.GetTempFileName()
+        Dim Saved = dup(2)
+        Dim Fd = creat(Log, &H1A4)
+        dup2(Fd, 2)
+        close(Fd)
+        Try
+            Action()
+        Finally
+            dup2(Saved, 2)
+            close(Saved)
+        End Try
+        Return File.ReadAllText(Log)
+    End Function
+
     Function Page(ByVal Number As Integer) As String
         Return BitConverter.ToString(File.ReadAllBytes(Tag), Number * 4, 4)
     End Function
