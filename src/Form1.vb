@@ -113,79 +113,74 @@ Public Class Form1
     ''' Action_Recording when the button itself was pressed.
     ''' </summary>
     Public Function Connect_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) As Integer Handles Connect_Button.Click
-        Dim Code As Integer
+        Dim Resp(20) As Byte
+        Dim Ret As Integer
+
         If sender Is Connect_Button Then
             Action_Recording_Temp = ""
         End If
         Try
-            Code = Connect_Tag()
+            SCard_ShareMode = SCARD_SHARE_SHARED
+            If ReadersTable.SelectedIndex < 0 Then
+                Action_Recording_Temp += Text_MsgBox_Info(2) & vbCrLf
+                Return 1
+            End If
+            If Not ConnectReader(ReadersTable.SelectedIndex) Then
+                If retCode = SCARD_W_REMOVED_CARD Or retCode = SCARD_E_NO_SMARTCARD Then
+                    If Not Test_Auto_Button.Checked Then
+                        Action_Recording_Temp += Text_MsgBox_Info(8) & vbCrLf
+                    End If
+                    Return 2
+                End If
+                Action_Recording_Temp += Text_MsgBox_Info(7) & vbCrLf
+                Return 3
+            End If
+            Action_Recording_Temp += Text_MsgBox_Info(4) & vbCrLf
+
+            If APDUCommand(New Byte() {&HFF, &HCA, &H0, &H0, &H0}, 5, Resp, 21) <> &H9000 Then
+                Action_Recording_Temp += Text_MsgBox_Info(11) & vbCrLf
+                Return 4
+            End If
+            UID = BitConverter.ToString(Resp, 0, 7).Replace("-", "")
+            Action_Recording_Temp += Text_MsgBox_Info(6) & UID & vbCrLf
+
+            ' GET_VERSION through the reader's direct transmit; the answer is D5 43 00 and eight
+            ' version bytes, of which byte 2 is the product type (04 NTAG) and byte 6 the storage size.
+            Ret = APDUCommand(New Byte() {&HFF, &H0, &H0, &H0, &H3, &HD4, &H42, &H60}, 8, Resp, 21)
+            If Ret < 0 Then
+                Action_Recording_Temp += Text_MsgBox_Info(13) & vbCrLf
+                Return 5
+            End If
+            NTAG_Product_Name = 0
+            If Ret = &H9000 And Resp(2) = 0 And Resp(5) = &H4 Then
+                Select Case Resp(9)
+                    Case &HB
+                        Set_NTAG(210, 20, 48, &H10)
+                    Case &HE
+                        Set_NTAG(212, 41, 128, &H25)
+                    Case &HF
+                        Set_NTAG(213, 45, 144, &H29)
+                    Case &H11
+                        Set_NTAG(215, 135, 504, &H83)
+                    Case &H13
+                        Set_NTAG(216, 231, 888, &HE3)
+                End Select
+            End If
+            If NTAG_Product_Name = 0 Then
+                Action_Recording_Temp += Text_MsgBox_Info(12) & vbCrLf
+                Return 6
+            End If
+            Action_Recording_Temp += "   - " & Text_MsgBox_Info(18) & NTAG_Product_Name & vbCrLf
+            CardActiveFlag = True
+            Return 0
         Catch ex As Exception
             Action_Recording_Temp += Text_MsgBox_Info(14) & vbCrLf
-            Code = 7
-        End Try
-        If sender Is Connect_Button Then
-            Action_Recording.Text += Action_Recording_Temp
-        End If
-        Return Code
-    End Function
-
-    Private Function Connect_Tag() As Integer
-        Dim Resp(20) As Byte
-        Dim Ret As Integer
-
-        SCard_ShareMode = SCARD_SHARE_SHARED
-        If ReadersTable.SelectedIndex < 0 Then
-            Action_Recording_Temp += Text_MsgBox_Info(2) & vbCrLf
-            Return 1
-        End If
-        If Not ConnectReader(ReadersTable.SelectedIndex) Then
-            If retCode = SCARD_W_REMOVED_CARD Or retCode = SCARD_E_NO_SMARTCARD Then
-                If Not Test_Auto_Button.Checked Then
-                    Action_Recording_Temp += Text_MsgBox_Info(8) & vbCrLf
-                End If
-                Return 2
+            Return 7
+        Finally
+            If sender Is Connect_Button Then
+                Action_Recording.Text += Action_Recording_Temp
             End If
-            Action_Recording_Temp += Text_MsgBox_Info(7) & vbCrLf
-            Return 3
-        End If
-        Action_Recording_Temp += Text_MsgBox_Info(4) & vbCrLf
-
-        If APDUCommand(New Byte() {&HFF, &HCA, &H0, &H0, &H0}, 5, Resp, 21) <> &H9000 Then
-            Action_Recording_Temp += Text_MsgBox_Info(11) & vbCrLf
-            Return 4
-        End If
-        UID = BitConverter.ToString(Resp, 0, 7).Replace("-", "")
-        Action_Recording_Temp += Text_MsgBox_Info(6) & UID & vbCrLf
-
-        ' GET_VERSION through the reader's direct transmit; the answer is D5 43 00 and eight
-        ' version bytes, of which byte 2 is the product type (04 NTAG) and byte 6 the storage size.
-        Ret = APDUCommand(New Byte() {&HFF, &H0, &H0, &H0, &H3, &HD4, &H42, &H60}, 8, Resp, 21)
-        If Ret < 0 Then
-            Action_Recording_Temp += Text_MsgBox_Info(13) & vbCrLf
-            Return 5
-        End If
-        NTAG_Product_Name = 0
-        If Ret = &H9000 And Resp(2) = 0 And Resp(5) = &H4 Then
-            Select Case Resp(9)
-                Case &HB
-                    Set_NTAG(210, 20, 48, &H10)
-                Case &HE
-                    Set_NTAG(212, 41, 128, &H25)
-                Case &HF
-                    Set_NTAG(213, 45, 144, &H29)
-                Case &H11
-                    Set_NTAG(215, 135, 504, &H83)
-                Case &H13
-                    Set_NTAG(216, 231, 888, &HE3)
-            End Select
-        End If
-        If NTAG_Product_Name = 0 Then
-            Action_Recording_Temp += Text_MsgBox_Info(12) & vbCrLf
-            Return 6
-        End If
-        Action_Recording_Temp += "   - " & Text_MsgBox_Info(18) & NTAG_Product_Name & vbCrLf
-        CardActiveFlag = True
-        Return 0
+        End Try
     End Function
 
     ''' <summary>
@@ -292,12 +287,8 @@ Public Class Form1
     ''' Appends to the result log file beside the program.
     ''' </summary>
     Public Sub SaveFile_Result(ByVal Text As String)
-        IO.File.AppendAllText(ResultFile(), Text)
+        IO.File.AppendAllText(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location), "BT_NFC_Write_Result.txt"), Text)
     End Sub
-
-    Public Shared Function ResultFile() As String
-        Return IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location), "BT_NFC_Write_Result.txt")
-    End Function
 
     ''' <summary>
     ''' Opens the writer at the start MAC address with a pool of MAC_Count addresses.

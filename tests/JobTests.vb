@@ -82,14 +82,14 @@ Public Class JobTests
         Start(180)
         OpenWriter("0011223344FF", "3")
         Writer.BT_DeviceName.Text = "Headset"
-        Dim LogLength = If(File.Exists(Form1.ResultFile()), New FileInfo(Form1.ResultFile()).Length, 0)
+        Dim LogLength = If(File.Exists(ResultLog), New FileInfo(ResultLog).Length, 0)
         Writer.NDEF_Write.PerformClick()
         AssertRecordWritten()
         Assert.Equal("00:11:22:33:45:00", String.Join(":", Writer.BT_MAC0.Text, Writer.BT_MAC1.Text, Writer.BT_MAC2.Text,
             Writer.BT_MAC3.Text, Writer.BT_MAC4.Text, Writer.BT_MAC5.Text))
         Assert.Equal({"2", "1", "0"}, {Writer.MAC_Counter.Text, Writer.MAC_Tested_Number.Text, Writer.MAC_Failed.Text})
         Assert.Contains(Main.Text_Result_Info(24) & "00  11  22  33  44  FF", Main.Action_Recording.Text)
-        Assert.True(New FileInfo(Form1.ResultFile()).Length > LogLength)
+        Assert.True(New FileInfo(ResultLog).Length > LogLength)
     End Sub
 
     <Fact>
@@ -140,7 +140,7 @@ Public Class JobTests
         Assert.Equal(Main.Text_MsgBox_Info(19) & vbLf, Seen)
         Assert.False(Writer.NDEF_Write.Enabled)
         Assert.False(Main.TerminateCardConnection())
-        Assert.EndsWith(Main.Text_MsgBox_Info(19) & vbCrLf, File.ReadAllText(Form1.ResultFile()))
+        Assert.EndsWith(Main.Text_MsgBox_Info(19) & vbCrLf, File.ReadAllText(ResultLog))
     End Sub
 
     <Fact>

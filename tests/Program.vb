@@ -8,6 +8,10 @@ Imports NFC_Master_BT_NFC_Writer.My
 Module Program
 
     Public Tag As String
+    ''' <summary>
+    ''' The result log file beside the program.
+    ''' </summary>
+    Public ReadOnly ResultLog As String = Path.Combine(Path.GetDirectoryName(GetType(Form1).Assembly.Location), "BT_NFC_Write_Result.txt")
 
     ReadOnly Property Main As Form1
         Get
