@@ -166,6 +166,8 @@ Public Class NTAGWriteForm
 
         Dim TimeInfo As String
         Dim Resp(20) As Byte
+        ' The timer is held while a message box is shown, so no tick re-enters the write.
+        Dim Timer2_Was_Enabled As Boolean
 
         If result <> 0 Then
 
@@ -217,16 +219,16 @@ Public Class NTAGWriteForm
             End If
             Exit Sub
         End If
-        ' The tag's product must match the one chosen in Form1. The timer is paused around the
-        ' buzzer call.
+        ' The tag's product must match the one chosen in Form1. The timer is paused until the
+        ' message box is closed.
         If Not Form1.NTAG_Product_Name = Form1.NTAG_TYpe_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) Then
 
             StopTimer2()
             Form1.YellowLEDBUZ()
-            ContinuTimer2()
 
             Form1.Disconnect_Button_Click(sender, e)
             MsgBox(Form1.Text_MsgBox_Info(15) & Form1.NTAG_Product_Name & Form1.Text_MsgBox_Info(16) & Form1.NTAG_TYpe_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) & ").")
+            ContinuTimer2()
             Form1.Action_Recording_Temp += Form1.Text_MsgBox_Info(15) & Form1.NTAG_Product_Name & Form1.Text_MsgBox_Info(16) & Form1.NTAG_TYpe_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) & ")."
             Exit Sub
         End If
@@ -235,7 +237,10 @@ Public Class NTAGWriteForm
             If Not (Form1.NTAG_Product_Name = &HD5) Then
                 Form1.YellowLEDBUZ()
                 Form1.Disconnect_Button_Click(sender, e)
+                Timer2_Was_Enabled = Timer2.Enabled
+                Timer2.Enabled = False
                 MessageBox.Show(Form1.Text_MsgBox_Info(17))
+                Timer2.Enabled = Timer2_Was_Enabled
                 Exit Sub
             End If
         Else
@@ -278,7 +283,10 @@ Public Class NTAGWriteForm
                 result = Form1.ConnectReader(Form1.ReadersTable.SelectedIndex)
                 Form1.RedLEDBUZ()
                 Form1.Disconnect_Button_Click(sender, e)
+                Timer2_Was_Enabled = Timer2.Enabled
+                Timer2.Enabled = False
                 MsgBox(Form1.Text_Result_Info(22))
+                Timer2.Enabled = Timer2_Was_Enabled
                 Exit Sub
             End If
         End If
@@ -303,9 +311,12 @@ Public Class NTAGWriteForm
                 Form1.RedLEDBUZ()
                 Form1.Disconnect_Button_Click(sender, e)
 
+                Timer2_Was_Enabled = Timer2.Enabled
+                Timer2.Enabled = False
                 MsgBox(Form1.Text_Result_Info(23))
                 ' Only a failed page write counts in MAC_Failed.
                 MAC_Failed.Text = Val(MAC_Failed.Text) + 1
+                Timer2.Enabled = Timer2_Was_Enabled
                 Exit Sub
             End If
         Next
@@ -505,8 +516,17 @@ Public Class NTAGWriteForm
 
         ' The TLV length leaves out its own two bytes and the end byte, which is not counted yet.
         ' Example: a 39-byte header plus a 38-byte payload gives User_Memory_Len 77 and a length
-        ' of 75. The end byte goes at index 77, for 78 bytes in all.
-        User_Memory_Data(1) = User_Memory_Len - 2
+        ' of 75. The end byte goes at index 77, for 78 bytes in all. A length above 254 takes the
+        ' three-byte form FF, high byte, low byte, so the message moves up by two bytes.
+        If User_Memory_Len - 2 > 254 Then
+            Array.Copy(User_Memory_Data, 2, User_Memory_Data, 4, User_Memory_Len - 2)
+            User_Memory_Data(2) = (User_Memory_Len - 2) \ 256
+            User_Memory_Data(3) = (User_Memory_Len - 2) Mod 256
+            User_Memory_Data(1) = &HFF
+            User_Memory_Len += 2
+        Else
+            User_Memory_Data(1) = User_Memory_Len - 2
+        End If
         NDEF_Message_Len = User_Memory_Data(1)
         User_Memory_Data(User_Memory_Len) = &HFE
         User_Memory_Len += 1

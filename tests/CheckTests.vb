@@ -11,6 +11,16 @@ Public Class CheckTests
         OpenWriter("0011223344FF", "3")
         Dim Seen = Answering(Sub() Writer.NDEF_Write.PerformClick())
         Assert.Equal(Main.Text_MsgBox_Info(15) & "215" & Main.Text_MsgBox_Info(16) & "213).", Seen.Trim())
+        ' In auto mode the timer is held while the message is shown, and runs again after.
+        Dim Held As New List(Of Boolean)
+        Main.Test_Auto_Button.Checked = True
+        Answering(Sub()
+                      Writer.NDEF_AutoWrite.PerformClick()
+                      Wait(3500)
+                  End Sub, Sub() Held.Add(Writer.Timer2.Enabled))
+        Assert.Equal({False}, Held.ToArray())
+        Assert.True(Writer.Timer2.Enabled)
+        Writer.NDEF_AutoWrite.PerformClick()
         Assert.All(File.ReadAllBytes(Tag).Skip(8), Sub(B) Assert.Equal(0, B))
     End Sub
 

@@ -110,6 +110,17 @@ Public Class JobTests
         Assert.Equal("", Seen)
         AssertRecordWritten()
         Assert.True(Writer.MAC_Counter.Text < 5)
+        ' A page that the tag refuses (locked in page 2): the timer is held while the failure is
+        ' shown, and runs again after.
+        Dim Held As New List(Of Boolean)
+        Dim Memory = File.ReadAllBytes(Tag)
+        Memory(11) = &H4
+        File.WriteAllBytes(Tag, Memory)
+        Seen = Answering(Sub() Wait(3500), Sub() Held.Add(Writer.Timer2.Enabled))
+        Assert.Equal(Main.Text_Result_Info(23) & vbLf, Seen)
+        Assert.Equal({False}, Held.ToArray())
+        Assert.Equal("1", Writer.MAC_Failed.Text)
+        Assert.True(Writer.Timer2.Enabled)
         Writer.NDEF_AutoWrite.PerformClick()
         Assert.False(Writer.Timer2.Enabled)
     End Sub

@@ -52,15 +52,16 @@ Module Program
     End Sub
 
     ''' <summary>
-    ''' Runs Action and closes each dialog it opens, the result dialog with its own Close button.
-    ''' Returns the dialogs' texts.
+    ''' Runs Action and closes each dialog it opens, the result dialog with its own Close button,
+    ''' after running Shown, when given, while the dialog is still open. Returns the dialogs' texts.
     ''' </summary>
-    Function Answering(ByVal Action As Action) As String
+    Function Answering(ByVal Action As Action, Optional ByVal Shown As Action = Nothing) As String
         Dim Seen As String = ""
         Dim Closer As New Timer With {.Interval = 200}
         AddHandler Closer.Tick, Sub()
                                     For Each Dialog As Form In Application.OpenForms
                                         If Not Dialog.Modal Then Continue For
+                                        If Shown IsNot Nothing Then Shown()
                                         If TypeOf Dialog Is ErrMsgBox Then
                                             Seen += CType(Dialog, ErrMsgBox).ErrMsgText.Text & vbLf
                                             CType(Dialog, ErrMsgBox).Close_Button.PerformClick()

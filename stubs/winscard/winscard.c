@@ -7,7 +7,8 @@
  * and a tag lies on it while the file exists. The file is the tag's whole memory, four bytes a
  * page; its size makes the chip (80 NTAG210, 164 NTAG212, 180 NTAG213, 540 NTAG215,
  * 924 NTAG216). Any other size is a tag that is no NTAG and refuses GET_VERSION.
- * Commands are those of an ACR122U reader. Page writes and LED/buzzer commands print a line
+ * The static lock bits of page 2 (bytes 2 and 3) lock pages 3 to 15 against writes, as on a real
+ * tag. Commands are those of an ACR122U reader. Page writes and LED/buzzer commands print a line
  * to stderr. */
 #include <stdint.h>
 #include <stdio.h>
@@ -84,6 +85,10 @@ int32_t SCardDisconnect(intptr_t card, uint32_t disposition) {
     return SCARD_S_SUCCESS;
 }
 
+static int locked(const unsigned char *mem, int page) {
+    return page >= 3 && page <= 15 && (mem[10 + page / 8] >> (page % 8) & 1);
+}
+
 static const unsigned char STORAGE_SIZE[][2] = { {80 / 4, 0x0B}, {164 / 4, 0x0E}, {180 / 4, 0x0F}, {540 / 4, 0x11}, {924 / 4, 0x13} };
 
 /* Builds the answer to one command into out (data then status word); returns its length. */
@@ -102,7 +107,7 @@ static uint32_t answer(const unsigned char *in, uint32_t len, unsigned char *out
         return 18;
     }
     if (len == 9 && in[0] == 0xFF && in[1] == 0xD6 && in[2] == 0 && in[4] == 4 && in[3] > 1 && in[3] < pages
-        && write_page(in[3], in + 5) == 0) {
+        && !locked(mem, in[3]) && write_page(in[3], in + 5) == 0) {
         out[0] = 0x90; out[1] = 0;
         return 2;
     }
