@@ -162,9 +162,6 @@ Public Class NTAGWriteForm
         result = Form1.Connect_Button_Click(sender, e)
 
         Dim Temp1 As String
-        Dim TextLenghData As Integer
-
-        Dim TimeInfo As String
         Dim Resp(20) As Byte
         ' The timer is held while a message box is shown, so no tick re-enters the write.
         Dim Timer2_Was_Enabled As Boolean
@@ -758,8 +755,6 @@ Public Class NTAGWriteForm
     ''' </summary>
     Public Function ConvertToASCII(ByVal InputText As String, ByRef NDEFWriteData() As Byte) As Byte
         Dim TempText As String
-        Dim int_Text As String
-        Dim Temp(5) As Byte
         Dim I As Integer
 
 
@@ -896,7 +891,6 @@ Public Class NTAGWriteForm
     ''' end.
     ''' </summary>
     Private Sub BT_MAC0_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC0.TextChanged
-        Dim Temp As String = ""
         Dim Temp2 As String
         Temp2 = Trim(BT_MAC0.Text.ToUpper())
         If Len(Temp2) = 1 Then
@@ -907,7 +901,6 @@ Public Class NTAGWriteForm
     End Sub
 
     Private Sub BT_MAC1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC1.TextChanged
-        Dim Temp As String = ""
         Dim Temp2 As String
         Temp2 = Trim(BT_MAC1.Text.ToUpper())
         If Len(Temp2) = 1 Then
@@ -918,7 +911,6 @@ Public Class NTAGWriteForm
     End Sub
 
     Private Sub BT_MAC2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC2.TextChanged
-        Dim Temp As String = ""
         Dim Temp2 As String
         Temp2 = Trim(BT_MAC2.Text.ToUpper())
         If Len(Temp2) = 1 Then
@@ -929,7 +921,6 @@ Public Class NTAGWriteForm
     End Sub
 
     Private Sub BT_MAC3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC3.TextChanged
-        Dim Temp As String = ""
         Dim Temp2 As String
         Temp2 = Trim(BT_MAC3.Text.ToUpper())
         If Len(Temp2) = 1 Then
@@ -940,7 +931,6 @@ Public Class NTAGWriteForm
     End Sub
 
     Private Sub BT_MAC4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC4.TextChanged
-        Dim Temp As String = ""
         Dim Temp2 As String
         Temp2 = Trim(BT_MAC4.Text.ToUpper())
         If Len(Temp2) = 1 Then
@@ -951,7 +941,6 @@ Public Class NTAGWriteForm
     End Sub
 
     Private Sub BT_MAC5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC5.TextChanged
-        Dim Temp As String = ""
         Dim Temp2 As String
         Temp2 = Trim(BT_MAC5.Text.ToUpper())
         If Len(Temp2) = 1 Then
@@ -1093,14 +1082,7 @@ Public Class NTAGWriteForm
     ''' </summary>
     Public Function Read_TAG_Memory()
         Dim Ret As Integer
-        Dim ReadAPDU(20) As Byte
         Dim Resp(20) As Byte
-
-        Dim UID As String = ""
-        Dim ATR As String = ""
-        Dim TempATR As String = ""
-        Dim CardStatus As String = ""
-        Dim CardProtocal As String = ""
 
         Form1.UID = ""
 
@@ -1174,16 +1156,6 @@ Public Class NTAGWriteForm
     ''' Timer2_Start_Index is true only while the write call runs.
     ''' </summary>
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        Dim Ret As Integer
-        Dim ReadAPDU(20) As Byte
-        Dim Resp(20) As Byte
-        Dim bRet As Boolean
-
-        Dim temp As Integer
-
-        Dim Command_Index As Boolean = False
-        Dim Data_Transfor_Index As Boolean = False
-
         Timer2_Start_Index = True
         Ex_Index = 0
         iLoop = 0
