@@ -27,7 +27,7 @@ Public Class Form1
     ''' <summary>
     ''' The product code of each entry of RequiredNTAG_Type.
     ''' </summary>
-    Public NTAG_TYpe_Name_Code() As Integer = {210, 212, 213, 215, 216}
+    Public NTAG_Type_Name_Code() As Integer = {210, 212, 213, 215, 216}
 
     Public Text_MsgBox_Info() As String = {
         "The start MAC address must be 12 hex digits.",

@@ -15,7 +15,7 @@ Public Class NTAGWriteForm
         Dim NDEF_CARD_INVALID As Byte
         Dim NDEF_CARD_INITIALISED As SByte
         Dim NDEF_CARD_READ_WRITE As Byte
-        Dim PublicNDEF_CARD_READ_ONLY As Byte
+        Dim NDEF_CARD_READ_ONLY As Byte
     End Structure
 
     Structure NDEF_CHK_NDEF_INFO
@@ -126,7 +126,7 @@ Public Class NTAGWriteForm
     ''' <summary>
     ''' The next address to write, read back as a six-byte number.
     ''' </summary>
-    Public Mac_Wrote_Addr As ULong = 0
+    Public Next_Mac_Addr As ULong = 0
     ''' <summary>
     ''' Number of writes allowed while Form1.ReaderType is nonzero.
     ''' </summary>
@@ -218,15 +218,15 @@ Public Class NTAGWriteForm
         End If
         ' The tag's product must match the one chosen in Form1. The timer is paused until the
         ' message box is closed.
-        If Not Form1.NTAG_Product_Name = Form1.NTAG_TYpe_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) Then
+        If Not Form1.NTAG_Product_Name = Form1.NTAG_Type_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) Then
 
             StopTimer2()
             Form1.YellowLEDBUZ()
 
             Form1.Disconnect_Button_Click(sender, e)
-            MsgBox(Form1.Text_MsgBox_Info(15) & Form1.NTAG_Product_Name & Form1.Text_MsgBox_Info(16) & Form1.NTAG_TYpe_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) & ").")
+            MsgBox(Form1.Text_MsgBox_Info(15) & Form1.NTAG_Product_Name & Form1.Text_MsgBox_Info(16) & Form1.NTAG_Type_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) & ").")
             ContinuTimer2()
-            Form1.Action_Recording_Temp += Form1.Text_MsgBox_Info(15) & Form1.NTAG_Product_Name & Form1.Text_MsgBox_Info(16) & Form1.NTAG_TYpe_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) & ")."
+            Form1.Action_Recording_Temp += Form1.Text_MsgBox_Info(15) & Form1.NTAG_Product_Name & Form1.Text_MsgBox_Info(16) & Form1.NTAG_Type_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) & ")."
             Exit Sub
         End If
         ' In manual mode with a nonzero reader type, only product &HD5 may be written.
@@ -335,7 +335,7 @@ Public Class NTAGWriteForm
 
         ' This runs after the increment, so it holds the address for the next tag. "0000" pads the
         ' 12 digits to 16, which relies on each box holding exactly two digits.
-        Mac_Wrote_Addr = CULng("&H" & "0000" & BT_MAC0.Text & BT_MAC1.Text & BT_MAC2.Text & BT_MAC3.Text & BT_MAC4.Text & BT_MAC5.Text)
+        Next_Mac_Addr = CULng("&H" & "0000" & BT_MAC0.Text & BT_MAC1.Text & BT_MAC2.Text & BT_MAC3.Text & BT_MAC4.Text & BT_MAC5.Text)
         Form1.Action_Recording.Text += Form1.Action_Recording_Temp + vbCrLf
         Form1.SaveFile_Result(Form1.Action_Recording_Temp & vbCrLf)
         ' This loop body runs at most once and acts as an If. When the pool reaches zero, the
