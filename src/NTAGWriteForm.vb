@@ -44,7 +44,7 @@ Public Class NTAGWriteForm
     Dim Language_Code(11) As String
     Dim BT_Device_Class_Code(5) As String
 
-    Dim Old_Color As Object
+    Dim Old_Color As Color
 
     Dim NDEF_Message_TLV As Byte = &H3
     Dim NDEF_Message_Len As Byte = 0
@@ -229,9 +229,9 @@ Public Class NTAGWriteForm
             Form1.Action_Recording_Temp += Form1.Text_MsgBox_Info(15) & Form1.NTAG_Product_Name & Form1.Text_MsgBox_Info(16) & Form1.NTAG_Type_Name_Code(Form1.RequiredNTAG_Type.SelectedIndex) & ")."
             Exit Sub
         End If
-        ' In manual mode with a nonzero reader type, only product &HD5 may be written.
+        ' In manual mode with a nonzero reader type, only product 213 may be written.
         If Form1.Test_Manual_Button.Checked = True And Form1.ReaderType <> 0 Then
-            If Not (Form1.NTAG_Product_Name = &HD5) Then
+            If Not (Form1.NTAG_Product_Name = 213) Then
                 Form1.YellowLEDBUZ()
                 Form1.Disconnect_Button_Click(sender, e)
                 Timer2_Was_Enabled = Timer2.Enabled
@@ -244,9 +244,7 @@ Public Class NTAGWriteForm
             Me.EventResult.Text = Form1.Text_MsgBox_Info(18) & Form1.NTAG_Product_Name & " ." & vbCrLf
         End If
 
-        Temp1 = ""
-
-        EventResult.BackColor = CType(Old_Color, Color)
+        EventResult.BackColor = Old_Color
         EventResult.Text = ""
         ' In the header, index 3 holds the page and index 4 the data length of 4; the data goes in
         ' 5 to 8.
@@ -338,13 +336,12 @@ Public Class NTAGWriteForm
         Next_Mac_Addr = CULng("&H" & "0000" & BT_MAC0.Text & BT_MAC1.Text & BT_MAC2.Text & BT_MAC3.Text & BT_MAC4.Text & BT_MAC5.Text)
         Form1.Action_Recording.Text += Form1.Action_Recording_Temp + vbCrLf
         Form1.SaveFile_Result(Form1.Action_Recording_Temp & vbCrLf)
-        ' This loop body runs at most once and acts as an If. When the pool reaches zero, the
-        ' dialog stops the timer and disables the write buttons, and the method returns before the
-        ' disconnect below.
-        While CDbl(MAC_Counter.Text) = 0
+        ' When the pool reaches zero, the dialog stops the timer and disables the write buttons,
+        ' and the method returns before the disconnect below.
+        If CDbl(MAC_Counter.Text) = 0 Then
             PictureChange(My.Resources.Good, Form1.Text_MsgBox_Info(19))
             Exit Sub
-        End While
+        End If
         Form1.Disconnect_Button_Click(sender, e)
     End Sub
 
@@ -416,7 +413,7 @@ Public Class NTAGWriteForm
 
         temp = Get_NDEF_Message()
         If temp = 0 Then
-            Me.EventResult.Text = Form1.Text_Result_Info(28) & Convert.ToString(Form1.NTAG_User_Memory_Len) & Form1.Text_Result_Info(29) & Convert.ToString(User_Memory_Len) & Form1.Text_Result_Info(30)
+            Me.EventResult.Text = Form1.Text_Result_Info(28) & Form1.NTAG_User_Memory_Len & Form1.Text_Result_Info(29) & User_Memory_Len & Form1.Text_Result_Info(30)
             Return 0
         End If
         Return 1
@@ -1193,7 +1190,7 @@ Public Class NTAGWriteForm
     ''' Always disables the manual write button, but disables the auto button only if the timer was
     ''' running. The dialog is modal, so the caller waits until it closes.
     ''' </summary>
-    Public Function PictureChange(ByVal MyPicture As System.Drawing.Image, ByVal MyString As String)
+    Public Sub PictureChange(ByVal MyPicture As System.Drawing.Image, ByVal MyString As String)
         ErrMsgBox.ResultPicture.Image = MyPicture
         ErrMsgBox.ErrMsgText.Text = MyString
         If Timer2.Enabled Then
@@ -1203,6 +1200,6 @@ Public Class NTAGWriteForm
 
         NDEF_Write.Enabled = False
         ErrMsgBox.ShowDialog()
-    End Function
+    End Sub
 
 End Class
