@@ -888,62 +888,62 @@ Public Class NTAGWriteForm
     ''' end.
     ''' </summary>
     Private Sub BT_MAC0_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC0.TextChanged
-        Dim Temp2 As String
-        Temp2 = Trim(BT_MAC0.Text.ToUpper())
-        If Len(Temp2) = 1 Then
-            Temp2 = "0" + Temp2
+        Dim Temp As String
+        Temp = Trim(BT_MAC0.Text.ToUpper())
+        If Len(Temp) = 1 Then
+            Temp = "0" + Temp
         End If
-        BT_MAC0.Text = Temp2
+        BT_MAC0.Text = Temp
         BT_MAC0.SelectionStart = 2
     End Sub
 
     Private Sub BT_MAC1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC1.TextChanged
-        Dim Temp2 As String
-        Temp2 = Trim(BT_MAC1.Text.ToUpper())
-        If Len(Temp2) = 1 Then
-            Temp2 = "0" + Temp2
+        Dim Temp As String
+        Temp = Trim(BT_MAC1.Text.ToUpper())
+        If Len(Temp) = 1 Then
+            Temp = "0" + Temp
         End If
-        BT_MAC1.Text = Temp2
+        BT_MAC1.Text = Temp
         BT_MAC1.SelectionStart = 2
     End Sub
 
     Private Sub BT_MAC2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC2.TextChanged
-        Dim Temp2 As String
-        Temp2 = Trim(BT_MAC2.Text.ToUpper())
-        If Len(Temp2) = 1 Then
-            Temp2 = "0" + Temp2
+        Dim Temp As String
+        Temp = Trim(BT_MAC2.Text.ToUpper())
+        If Len(Temp) = 1 Then
+            Temp = "0" + Temp
         End If
-        BT_MAC2.Text = Temp2
+        BT_MAC2.Text = Temp
         BT_MAC2.SelectionStart = 2
     End Sub
 
     Private Sub BT_MAC3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC3.TextChanged
-        Dim Temp2 As String
-        Temp2 = Trim(BT_MAC3.Text.ToUpper())
-        If Len(Temp2) = 1 Then
-            Temp2 = "0" + Temp2
+        Dim Temp As String
+        Temp = Trim(BT_MAC3.Text.ToUpper())
+        If Len(Temp) = 1 Then
+            Temp = "0" + Temp
         End If
-        BT_MAC3.Text = Temp2
+        BT_MAC3.Text = Temp
         BT_MAC3.SelectionStart = 2
     End Sub
 
     Private Sub BT_MAC4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC4.TextChanged
-        Dim Temp2 As String
-        Temp2 = Trim(BT_MAC4.Text.ToUpper())
-        If Len(Temp2) = 1 Then
-            Temp2 = "0" + Temp2
+        Dim Temp As String
+        Temp = Trim(BT_MAC4.Text.ToUpper())
+        If Len(Temp) = 1 Then
+            Temp = "0" + Temp
         End If
-        BT_MAC4.Text = Temp2
+        BT_MAC4.Text = Temp
         BT_MAC4.SelectionStart = 2
     End Sub
 
     Private Sub BT_MAC5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_MAC5.TextChanged
-        Dim Temp2 As String
-        Temp2 = Trim(BT_MAC5.Text.ToUpper())
-        If Len(Temp2) = 1 Then
-            Temp2 = "0" + Temp2
+        Dim Temp As String
+        Temp = Trim(BT_MAC5.Text.ToUpper())
+        If Len(Temp) = 1 Then
+            Temp = "0" + Temp
         End If
-        BT_MAC5.Text = Temp2
+        BT_MAC5.Text = Temp
         BT_MAC5.SelectionStart = 2
     End Sub
 
