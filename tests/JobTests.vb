@@ -98,7 +98,6 @@ Public Class JobTests
         Main.Test_Auto_Button.Checked = True
         OpenWriter("0011223344FF", "5")
         Writer.BT_DeviceName.Text = "Headset"
-        Dim Tag1 = Tag
         File.Delete(Tag)
         Dim Seen = Answering(Sub()
                                  Writer.NDEF_AutoWrite.PerformClick()
